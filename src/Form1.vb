@@ -1,0 +1,259 @@
+Imports System.IO
+
+Public Class Form1
+
+    Friend no_esn2(53781) As String
+    Friend no_esn(53781) As String
+    Friend i_esn As Integer
+    Friend Now_id As Integer
+    Friend load_no As Integer
+    Friend TimeoutChk As Boolean
+    Friend now_text2 As Integer
+    Friend now_text As Integer
+    Friend now_esn As Integer
+    Friend lst2_h As Integer
+
+
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Me.Height = 269
+        load_dict()
+    End Sub
+    Private Sub load_dict()
+        Dim star_time = "开始时间 " & TimeOfDay
+        Dim Assembly_High As System.Reflection.Assembly
+        Assembly_High = System.Reflection.Assembly.GetExecutingAssembly()
+        Dim str_check As StreamReader = New StreamReader(Assembly_High.GetManifestResourceStream("WelneLin.check.exe"))
+        Dim read_word = str_check.ReadLine()
+        Dim Assembly_High2 As System.Reflection.Assembly
+        Assembly_High2 = System.Reflection.Assembly.GetExecutingAssembly()
+        Dim str_load As StreamReader = New StreamReader(Assembly_High.GetManifestResourceStream("WelneLin.speed.com"))
+
+        Dim read_word2 = str_load.ReadLine()
+        Dim old_read_word As String
+        old_read_word = Nothing
+        Dim old_read_trans As String
+        old_read_trans = Nothing
+        Dim find_word As Integer
+
+        ' Both resources are read in lockstep, a word line paired with a translation line, and the
+        ' loop ends when the translation stream runs out.
+        Do While str_check.Peek >= 0
+            ' Consecutive equal words are merged into one entry. read_word2 is used as the Like
+            ' pattern, so *, ?, # and [ inside a word act as wildcards.
+            If old_read_word = Nothing Or Not (old_read_word Like read_word2) Then
+                old_read_word = read_word2
+                no_esn(i_esn) = read_word2
+                no_esn2(find_word) = read_word
+                i_esn = i_esn + 1
+                find_word = find_word + 1
+            Else
+                ' A repeated word appends its translation to the previous entry on a new line, so
+                ' no_esn2(k) always stays the translation of no_esn(k).
+                no_esn2(find_word - 1) = no_esn2(find_word - 1) & vbCrLf & read_word
+                old_read_word = old_read_word
+            End If
+            read_word2 = str_load.ReadLine()
+            read_word = str_check.ReadLine()
+
+        Loop
+        str_check.Close()
+        str_load.Close()
+
+        Now_id = 0
+        ' Only the first 31 words (0 to 30) go into the list. DoEvents keeps the form responsive
+        ' while they are added.
+        Do
+            System.Windows.Forms.Application.DoEvents()
+            ' Len used as a condition is True for any non-empty entry, so blank slots are skipped.
+            If Len(no_esn(Now_id)) Then LstBoxESN.Items.Add(no_esn(Now_id))
+            Now_id = Now_id + 1
+            If Now_id > 30 Then Exit Do
+        Loop
+        StatusBar.Text = "词数:" & i_esn
+        Dim end_time As String
+        end_time = "完成时间 " & TimeOfDay
+
+        Label18.Text = "   " & "词数:" & i_esn
+
+    End Sub
+
+    Private Sub LstBoxESN_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LstBoxESN.SelectedIndexChanged
+        Try
+            Dim ed_word As String
+            now_text = Array.IndexOf(no_esn, LstBoxESN.Text)
+
+            If now_text < 0 Then
+                MsgBox(now_text)
+                now_text = (0 - now_text) Xor 53780
+                MsgBox(now_text)
+            End If
+            If now_text = 0 Then
+                StatusBar.Text = "单词号:" & now_text
+                TextBoxCHN.Text = no_esn2(now_text)
+                Exit Sub
+            Else
+
+                ' Picking the last or first visible item scrolls the 31-word window forward or
+                ' back, keeping the chosen word selected inside it.
+                Select Case LstBoxESN.SelectedIndex
+                    Case 30
+                        Dim lst2_h As Integer
+                        ed_word = LstBoxESN.Text
+                        LstBoxESN.Items.Clear()
+                        If now_text < 0 Then
+                            now_text = (0 - now_text) - 2
+                        End If
+                        StatusBar.Text = "单词号码为" & now_text
+                        If now_text + 30 >= (i_esn - 1) Then
+                            For now_esn = (i_esn - 1) - 30 To i_esn - 1
+                                If String.Equals(no_esn(now_esn), "") Then
+                                Else
+                                    LstBoxESN.Items.Add(no_esn(now_esn))
+                                End If
+                            Next now_esn
+                            lst2_h = (30 - ((i_esn - 1) - now_text))
+                            LstBoxESN.SelectedIndex = lst2_h
+                        Else
+                            For now_esn = now_text - 1 To now_text + 30 - 1
+                                If String.Equals(no_esn(now_esn), "") Then
+                                Else
+                                    LstBoxESN.Items.Add(no_esn(now_esn))
+                                End If
+                            Next now_esn
+                            LstBoxESN.SelectedIndex = 1
+                        End If
+                    Case 0
+                        Dim lst2_h As Integer
+                        Dim ed_word2 As String
+                        ed_word2 = LstBoxESN.Text
+                        now_text = Array.IndexOf(no_esn, ed_word2)
+                        If now_text < 29 And now_text >= 0 Then
+                            StatusBar.Text = "单词号:" & now_text
+                            TextBoxCHN.Text = no_esn2(now_text)
+                            Exit Sub
+                        Else
+                            LstBoxESN.Items.Clear()
+                            If now_text < 0 Then
+                                now_text = (0 - now_text) - 2
+                            End If
+                            StatusBar.Text = "单词号码为" & now_text
+                            If now_text + 30 >= (i_esn - 1) + 1 Then
+                                For now_esn = ((i_esn - 1) + 1) - 30 To (i_esn - 1) + 1
+                                    If String.Equals(no_esn(now_esn), "") Then
+                                    Else
+                                        LstBoxESN.Items.Add(no_esn(now_esn))
+                                    End If
+                                Next now_esn
+                                lst2_h = (30 - ((i_esn - 1) + 1 - now_text))
+                                LstBoxESN.SelectedIndex = lst2_h
+                            Else
+
+                                For now_esn = now_text - 29 To now_text + 1
+                                    If String.Equals(no_esn(now_esn), "") Then
+                                    Else
+                                        LstBoxESN.Items.Add(no_esn(now_esn))
+                                    End If
+                                Next now_esn
+                                LstBoxESN.SelectedIndex = 29
+                            End If
+                        End If
+
+                End Select
+
+            End If
+            If now_text >= 0 Then
+                StatusBar.Text = "单词号:" & now_text
+                TextBoxCHN.Text = no_esn2(now_text)
+            End If
+
+        Catch ex As Exception
+            MsgBox("selecct List error:")
+            MsgBox(ex.Message)
+        End Try
+    End Sub
+    Private Sub TextBoxInput_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBoxInput.KeyUp
+        Select Case e.KeyCode
+            Case Keys.Up
+                ' Up or Down moves focus to the list so the arrow keys browse the words from
+                ' there.
+                LstBoxESN.Focus()
+            Case Keys.Down
+                LstBoxESN.Focus()
+        End Select
+    End Sub
+    Private Sub TextBoxInput_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBoxInput.TextChanged
+        ' While TimeoutChk is False, a change only sets the flag unless the text is one character,
+        ' so the first multi-character change is not searched.
+        If TimeoutChk Or Len(TextBoxInput.Text) = 1 Then
+            Dim now As String
+            now = TextBoxInput.Text
+            ' Array.BinarySearch needs no_esn sorted in the default string comparer's order. A
+            ' miss returns the complement of the insertion point, which Xor -1 turns back into
+            ' that index; for example -5 Xor -1 = 4, the nearest following word.
+            now_text = Array.BinarySearch(no_esn, now)
+            If now_text < 0 Then now_text = now_text Xor -1
+            StatusBar.Text = "单词号:" & now_text
+            If Not Len(no_esn(0)) = 0 And Not Len(TextBoxInput.Text) = 0 Then
+                If now_text >= 0 Then
+                    TextBoxCHN.Text = no_esn2(now_text)
+
+                    If now_text + 30 - 1 >= i_esn - 1 - 1 Then
+                        Dim lst2_h As Integer
+                        LstBoxESN.Items.Clear()
+                        For now_esn = (i_esn - 1) - 30 To (i_esn - 1)
+                            If Len(no_esn(now_esn)) Then LstBoxESN.Items.Add(no_esn(now_esn))
+
+                        Next now_esn
+                        ' Near the end the list shows the last 31 words, so the match sits at
+                        ' index 30 - (last - now_text). For example, with i_esn = 100 and now_text
+                        ' = 95 the list holds 69..99 and index 26 is selected.
+                        lst2_h = (30 - ((i_esn - 1) - now_text))
+                        LstBoxESN.SelectedIndex = lst2_h
+                    Else
+                        LstBoxESN.Items.Clear()
+
+                        If now_text = 0 Then
+                            For Now_id = now_text To now_text + 30
+                                If Len(no_esn(Now_id)) Then LstBoxESN.Items.Add(no_esn(Now_id))
+                            Next Now_id
+                            LstBoxESN.SelectedIndex = 0
+                        Else
+
+                            ' Starting one word early keeps the previous word visible above the
+                            ' match, which is why index 1 is selected.
+                            For Now_id = now_text - 1 To now_text + 30 - 1
+                                If Len(no_esn(Now_id)) Then LstBoxESN.Items.Add(no_esn(Now_id))
+                            Next Now_id
+                            LstBoxESN.SelectedIndex = 1
+                        End If
+                    End If
+                End If
+            End If
+        Else
+            TimeoutChk = True
+        End If
+
+
+    End Sub
+
+    Private Sub LstBoxESN_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles LstBoxESN.KeyUp
+        If e.KeyCode = Keys.Enter Then
+            TextBoxInput.Text = LstBoxESN.Text
+            ' Selecting all the copied text lets the next keystroke replace it with a new search.
+            TextBoxInput.SelectAll()
+            TextBoxInput.Focus()
+        End If
+    End Sub
+
+    Private Sub LstBoxESN_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LstBoxESN.SelectedValueChanged
+
+    End Sub
+
+    Private Sub ToolStripSplitButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripSplitButtonTop.Click
+        Me.TopMost = Not Me.TopMost
+        ' LinkVisited mirrors TopMost, so the status label shows whether the window stays on top.
+        Me.ToolStripSplitButtonTop.LinkVisited = Me.TopMost
+
+
+    End Sub
+End Class
