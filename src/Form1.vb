@@ -37,7 +37,7 @@ Public Class Form1
 
         ' Both resources are read in lockstep, a word line paired with a translation line, and the
         ' loop ends when the translation stream runs out.
-        Do While str_check.Peek >= 0
+        Do While read_word IsNot Nothing
             ' Consecutive equal words are merged into one entry. read_word2 is used as the Like
             ' pattern, so *, ?, # and [ inside a word act as wildcards.
             If old_read_word = Nothing Or Not (old_read_word Like read_word2) Then
@@ -87,7 +87,7 @@ Public Class Form1
                 now_text = (0 - now_text) Xor 53780
                 MsgBox(now_text)
             End If
-            If now_text = 0 Then
+            If now_text = 0 Or now_text = i_esn - 1 Then
                 StatusBar.Text = "单词号:" & now_text
                 TextBoxCHN.Text = no_esn2(now_text)
                 Exit Sub
@@ -189,9 +189,11 @@ Public Class Form1
             now = TextBoxInput.Text
             ' Array.BinarySearch needs no_esn sorted in the default string comparer's order. A
             ' miss returns the complement of the insertion point, which Xor -1 turns back into
-            ' that index; for example -5 Xor -1 = 4, the nearest following word.
-            now_text = Array.BinarySearch(no_esn, now)
+            ' that index; for example -5 Xor -1 = 4, the nearest following word. Only the first
+            ' i_esn slots hold words, and a miss past the last word lands on the last one.
+            now_text = Array.BinarySearch(no_esn, 0, i_esn, now)
             If now_text < 0 Then now_text = now_text Xor -1
+            If now_text = i_esn Then now_text = i_esn - 1
             StatusBar.Text = "单词号:" & now_text
             If Not Len(no_esn(0)) = 0 And Not Len(TextBoxInput.Text) = 0 Then
                 If now_text >= 0 Then
