@@ -38,9 +38,8 @@ Public Class Form1
         ' Both resources are read in lockstep, a word line paired with a translation line, and the
         ' loop ends when the translation stream runs out.
         Do While read_word IsNot Nothing
-            ' Consecutive equal words are merged into one entry. read_word2 is used as the Like
-            ' pattern, so *, ?, # and [ inside a word act as wildcards.
-            If old_read_word = Nothing Or Not (old_read_word Like read_word2) Then
+            ' Consecutive equal words are merged into one entry.
+            If old_read_word = Nothing Or Not (old_read_word = read_word2) Then
                 old_read_word = read_word2
                 no_esn(i_esn) = read_word2
                 no_esn2(find_word) = read_word
