@@ -6,12 +6,9 @@ Public Class Form1
     Friend no_esn(53781) As String
     Friend i_esn As Integer
     Friend Now_id As Integer
-    Friend load_no As Integer
     Friend TimeoutChk As Boolean
-    Friend now_text2 As Integer
     Friend now_text As Integer
     Friend now_esn As Integer
-    Friend lst2_h As Integer
 
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -19,21 +16,15 @@ Public Class Form1
         load_dict()
     End Sub
     Private Sub load_dict()
-        Dim star_time = "开始时间 " & TimeOfDay
         Dim Assembly_High As System.Reflection.Assembly
         Assembly_High = System.Reflection.Assembly.GetExecutingAssembly()
         Dim str_check As StreamReader = New StreamReader(Assembly_High.GetManifestResourceStream("WelneLin.check.exe"))
         Dim read_word = str_check.ReadLine()
-        Dim Assembly_High2 As System.Reflection.Assembly
-        Assembly_High2 = System.Reflection.Assembly.GetExecutingAssembly()
         Dim str_load As StreamReader = New StreamReader(Assembly_High.GetManifestResourceStream("WelneLin.speed.com"))
 
         Dim read_word2 = str_load.ReadLine()
         Dim old_read_word As String
         old_read_word = Nothing
-        Dim old_read_trans As String
-        old_read_trans = Nothing
-        Dim find_word As Integer
 
         ' Both resources are read in lockstep, a word line paired with a translation line, and the
         ' loop ends when the translation stream runs out.
@@ -42,14 +33,12 @@ Public Class Form1
             If old_read_word = Nothing Or Not (old_read_word = read_word2) Then
                 old_read_word = read_word2
                 no_esn(i_esn) = read_word2
-                no_esn2(find_word) = read_word
+                no_esn2(i_esn) = read_word
                 i_esn = i_esn + 1
-                find_word = find_word + 1
             Else
                 ' A repeated word appends its translation to the previous entry on a new line, so
                 ' no_esn2(k) always stays the translation of no_esn(k).
-                no_esn2(find_word - 1) = no_esn2(find_word - 1) & vbCrLf & read_word
-                old_read_word = old_read_word
+                no_esn2(i_esn - 1) = no_esn2(i_esn - 1) & vbCrLf & read_word
             End If
             read_word2 = str_load.ReadLine()
             read_word = str_check.ReadLine()
@@ -69,8 +58,6 @@ Public Class Form1
             If Now_id > 30 Then Exit Do
         Loop
         StatusBar.Text = "词数:" & i_esn
-        Dim end_time As String
-        end_time = "完成时间 " & TimeOfDay
 
         Label18.Text = "   " & "词数:" & i_esn
 
@@ -78,7 +65,6 @@ Public Class Form1
 
     Private Sub LstBoxESN_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LstBoxESN.SelectedIndexChanged
         Try
-            Dim ed_word As String
             now_text = Array.IndexOf(no_esn, LstBoxESN.Text)
 
             If now_text < 0 Then
@@ -97,7 +83,6 @@ Public Class Form1
                 Select Case LstBoxESN.SelectedIndex
                     Case 30
                         Dim lst2_h As Integer
-                        ed_word = LstBoxESN.Text
                         LstBoxESN.Items.Clear()
                         If now_text < 0 Then
                             now_text = (0 - now_text) - 2
@@ -123,9 +108,7 @@ Public Class Form1
                         End If
                     Case 0
                         Dim lst2_h As Integer
-                        Dim ed_word2 As String
-                        ed_word2 = LstBoxESN.Text
-                        now_text = Array.IndexOf(no_esn, ed_word2)
+                        now_text = Array.IndexOf(no_esn, LstBoxESN.Text)
                         If now_text < 29 And now_text >= 0 Then
                             StatusBar.Text = "单词号:" & now_text
                             TextBoxCHN.Text = no_esn2(now_text)
@@ -184,13 +167,11 @@ Public Class Form1
         ' While TimeoutChk is False, a change only sets the flag unless the text is one character,
         ' so the first multi-character change is not searched.
         If TimeoutChk Or Len(TextBoxInput.Text) = 1 Then
-            Dim now As String
-            now = TextBoxInput.Text
             ' Array.BinarySearch needs no_esn sorted in the default string comparer's order. A
             ' miss returns the complement of the insertion point, which Xor -1 turns back into
             ' that index; for example -5 Xor -1 = 4, the nearest following word. Only the first
             ' i_esn slots hold words, and a miss past the last word lands on the last one.
-            now_text = Array.BinarySearch(no_esn, 0, i_esn, now)
+            now_text = Array.BinarySearch(no_esn, 0, i_esn, TextBoxInput.Text)
             If now_text < 0 Then now_text = now_text Xor -1
             If now_text = i_esn Then now_text = i_esn - 1
             StatusBar.Text = "单词号:" & now_text
