@@ -2,7 +2,7 @@ Imports System.IO
 
 Public Class Form1
 
-    Friend no_esn2(53781) As String
+    Friend no_chn(53781) As String
     Friend no_esn(53781) As String
     Friend i_esn As Integer
     Friend Now_id As Integer
@@ -19,29 +19,29 @@ Public Class Form1
         Dim Assembly_High As System.Reflection.Assembly
         Assembly_High = System.Reflection.Assembly.GetExecutingAssembly()
         Dim str_check As StreamReader = New StreamReader(Assembly_High.GetManifestResourceStream("WelneLin.check.exe"))
-        Dim read_word = str_check.ReadLine()
+        Dim read_trans = str_check.ReadLine()
         Dim str_load As StreamReader = New StreamReader(Assembly_High.GetManifestResourceStream("WelneLin.speed.com"))
 
-        Dim read_word2 = str_load.ReadLine()
+        Dim read_word = str_load.ReadLine()
         Dim old_read_word As String
         old_read_word = Nothing
 
         ' Both resources are read in lockstep, a word line paired with a translation line, and the
         ' loop ends when the translation stream runs out.
-        Do While read_word IsNot Nothing
+        Do While read_trans IsNot Nothing
             ' Consecutive equal words are merged into one entry.
-            If old_read_word = Nothing Or Not (old_read_word = read_word2) Then
-                old_read_word = read_word2
-                no_esn(i_esn) = read_word2
-                no_esn2(i_esn) = read_word
+            If old_read_word = Nothing Or Not (old_read_word = read_word) Then
+                old_read_word = read_word
+                no_esn(i_esn) = read_word
+                no_chn(i_esn) = read_trans
                 i_esn = i_esn + 1
             Else
                 ' A repeated word appends its translation to the previous entry on a new line, so
-                ' no_esn2(k) always stays the translation of no_esn(k).
-                no_esn2(i_esn - 1) = no_esn2(i_esn - 1) & vbCrLf & read_word
+                ' no_chn(k) always stays the translation of no_esn(k).
+                no_chn(i_esn - 1) = no_chn(i_esn - 1) & vbCrLf & read_trans
             End If
-            read_word2 = str_load.ReadLine()
-            read_word = str_check.ReadLine()
+            read_word = str_load.ReadLine()
+            read_trans = str_check.ReadLine()
 
         Loop
         str_check.Close()
@@ -74,7 +74,7 @@ Public Class Form1
             End If
             If now_text = 0 Or now_text = i_esn - 1 Then
                 StatusBar.Text = "单词号:" & now_text
-                TextBoxCHN.Text = no_esn2(now_text)
+                TextBoxCHN.Text = no_chn(now_text)
                 Exit Sub
             Else
 
@@ -111,7 +111,7 @@ Public Class Form1
                         now_text = Array.IndexOf(no_esn, LstBoxESN.Text)
                         If now_text < 29 And now_text >= 0 Then
                             StatusBar.Text = "单词号:" & now_text
-                            TextBoxCHN.Text = no_esn2(now_text)
+                            TextBoxCHN.Text = no_chn(now_text)
                             Exit Sub
                         Else
                             LstBoxESN.Items.Clear()
@@ -145,7 +145,7 @@ Public Class Form1
             End If
             If now_text >= 0 Then
                 StatusBar.Text = "单词号:" & now_text
-                TextBoxCHN.Text = no_esn2(now_text)
+                TextBoxCHN.Text = no_chn(now_text)
             End If
 
         Catch ex As Exception
@@ -177,7 +177,7 @@ Public Class Form1
             StatusBar.Text = "单词号:" & now_text
             If Not Len(no_esn(0)) = 0 And Not Len(TextBoxInput.Text) = 0 Then
                 If now_text >= 0 Then
-                    TextBoxCHN.Text = no_esn2(now_text)
+                    TextBoxCHN.Text = no_chn(now_text)
 
                     If now_text + 30 - 1 >= i_esn - 1 - 1 Then
                         Dim lst2_h As Integer

@@ -66,12 +66,12 @@ Public Class Form1Tests
     Public Sub ChoosingTheEdgeItemsScrollsTheListWindow()
         f.LstBoxESN.SelectedIndex = 5
         Assert.Equal("单词号:5", f.StatusBar.Text)
-        Assert.Equal(f.no_esn2(5), f.TextBoxCHN.Text)
+        Assert.Equal(f.no_chn(5), f.TextBoxCHN.Text)
 
         f.LstBoxESN.SelectedIndex = 30
         Assert.Equal(f.no_esn(29), f.LstBoxESN.Items(0))
         Assert.Equal("单词号:30", f.StatusBar.Text)
-        Assert.Equal(f.no_esn2(30), f.TextBoxCHN.Text)
+        Assert.Equal(f.no_chn(30), f.TextBoxCHN.Text)
 
         f.LstBoxESN.SelectedIndex = 0
         Assert.Equal(f.no_esn(0), f.LstBoxESN.Items(0))
