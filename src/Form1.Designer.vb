@@ -26,8 +26,8 @@ Partial Class Form1
       Me.LstBoxESN = New System.Windows.Forms.ComboBox()
       Me.StatusStrip1 = New System.Windows.Forms.StatusStrip()
       Me.StatusBar = New System.Windows.Forms.ToolStripStatusLabel()
-      Me.Label18 = New System.Windows.Forms.ToolStripStatusLabel()
-      Me.ToolStripSplitButtonTop = New System.Windows.Forms.ToolStripStatusLabel()
+      Me.ToolStripStatusLabelCount = New System.Windows.Forms.ToolStripStatusLabel()
+      Me.ToolStripStatusLabelTop = New System.Windows.Forms.ToolStripStatusLabel()
       Me.TextBoxInput = New System.Windows.Forms.TextBox()
       Me.TextBoxCHN = New System.Windows.Forms.TextBox()
       Me.StatusStrip1.SuspendLayout()
@@ -42,7 +42,7 @@ Partial Class Form1
       '
       'StatusStrip1
       '
-      Me.StatusStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.StatusBar, Me.Label18, Me.ToolStripSplitButtonTop})
+      Me.StatusStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.StatusBar, Me.ToolStripStatusLabelCount, Me.ToolStripStatusLabelTop})
       resources.ApplyResources(Me.StatusStrip1, "StatusStrip1")
       Me.StatusStrip1.Name = "StatusStrip1"
       '
@@ -51,16 +51,16 @@ Partial Class Form1
       Me.StatusBar.Name = "StatusBar"
       resources.ApplyResources(Me.StatusBar, "StatusBar")
       '
-      'Label18
+      'ToolStripStatusLabelCount
       '
-      Me.Label18.Name = "Label18"
-      resources.ApplyResources(Me.Label18, "Label18")
+      Me.ToolStripStatusLabelCount.Name = "ToolStripStatusLabelCount"
+      resources.ApplyResources(Me.ToolStripStatusLabelCount, "ToolStripStatusLabelCount")
       '
-      'ToolStripSplitButtonTop
+      'ToolStripStatusLabelTop
       '
-      resources.ApplyResources(Me.ToolStripSplitButtonTop, "ToolStripSplitButtonTop")
-      Me.ToolStripSplitButtonTop.IsLink = True
-      Me.ToolStripSplitButtonTop.Name = "ToolStripSplitButtonTop"
+      resources.ApplyResources(Me.ToolStripStatusLabelTop, "ToolStripStatusLabelTop")
+      Me.ToolStripStatusLabelTop.IsLink = True
+      Me.ToolStripStatusLabelTop.Name = "ToolStripStatusLabelTop"
       '
       'TextBoxInput
       '
@@ -93,8 +93,8 @@ Partial Class Form1
    Friend WithEvents LstBoxESN As System.Windows.Forms.ComboBox
    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
    Friend WithEvents StatusBar As System.Windows.Forms.ToolStripStatusLabel
-   Friend WithEvents Label18 As System.Windows.Forms.ToolStripStatusLabel
+   Friend WithEvents ToolStripStatusLabelCount As System.Windows.Forms.ToolStripStatusLabel
    Friend WithEvents TextBoxInput As System.Windows.Forms.TextBox
    Friend WithEvents TextBoxCHN As System.Windows.Forms.TextBox
-   Friend WithEvents ToolStripSplitButtonTop As System.Windows.Forms.ToolStripStatusLabel
+   Friend WithEvents ToolStripStatusLabelTop As System.Windows.Forms.ToolStripStatusLabel
 End Class

@@ -59,7 +59,7 @@ Public Class Form1
         Loop
         StatusBar.Text = "词数:" & i_esn
 
-        Label18.Text = "   " & "词数:" & i_esn
+        ToolStripStatusLabelCount.Text = "   " & "词数:" & i_esn
 
     End Sub
 
@@ -231,10 +231,10 @@ Public Class Form1
 
     End Sub
 
-    Private Sub ToolStripSplitButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripSplitButtonTop.Click
+    Private Sub ToolStripStatusLabelTop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripStatusLabelTop.Click
         Me.TopMost = Not Me.TopMost
         ' LinkVisited mirrors TopMost, so the status label shows whether the window stays on top.
-        Me.ToolStripSplitButtonTop.LinkVisited = Me.TopMost
+        Me.ToolStripStatusLabelTop.LinkVisited = Me.TopMost
 
 
     End Sub

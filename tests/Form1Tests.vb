@@ -39,7 +39,7 @@ Public Class Form1Tests
         Assert.Equal(31, f.LstBoxESN.Items.Count)
         Assert.Equal(words(0), f.LstBoxESN.Items(0))
         Assert.Equal("词数:" & count, f.StatusBar.Text)
-        Assert.Equal("   词数:" & count, f.Label18.Text)
+        Assert.Equal("   词数:" & count, f.ToolStripStatusLabelCount.Text)
     End Sub
 
     ' A hit, a miss (the nearest following word), a miss past the last word, and the last word.
@@ -107,11 +107,11 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub ClickingTheStatusLinkTogglesStayOnTop()
-        f.ToolStripSplitButtonTop.PerformClick()
+        f.ToolStripStatusLabelTop.PerformClick()
         Assert.False(f.TopMost)
-        Assert.False(f.ToolStripSplitButtonTop.LinkVisited)
-        f.ToolStripSplitButtonTop.PerformClick()
+        Assert.False(f.ToolStripStatusLabelTop.LinkVisited)
+        f.ToolStripStatusLabelTop.PerformClick()
         Assert.True(f.TopMost)
-        Assert.True(f.ToolStripSplitButtonTop.LinkVisited)
+        Assert.True(f.ToolStripStatusLabelTop.LinkVisited)
     End Sub
 End Class
