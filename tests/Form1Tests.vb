@@ -1,4 +1,4 @@
-' One test a job of shared/JOBS.md, each through a Form1 shown as the program shows it.
+' One test a job, each through a Form1 shown as the program shows it.
 Public Class Form1Tests
     Implements IDisposable
 
